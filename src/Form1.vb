@@ -296,7 +296,8 @@ Public Class Form1
         MyCountry = RegRead("HKCU\SOFTWARE\pelvovo\ClickToDial\MyCountry")
         MyArea = RegRead("HKCU\SOFTWARE\pelvovo\ClickToDial\MyArea")
         MyTown = RegRead("HKCU\SOFTWARE\pelvovo\ClickToDial\MyTown")
-        MyKey = RegRead("HKCU\SOFTWARE\pelvovo\ClickToDial\Mykey")
+        MyKey = RegRead("HKCU\SOFTWARE\pelvovo\ClickToDial\MyKey")
+        SUP.V9Phone.Checked = RegRead("HKCU\SOFTWARE\pelvovo\ClickToDial\V9") = "YES"
         ' A missing or non-numeric value gives 0, which is replaced by 50.
         Intnum = Val(RegRead("HKCU\SOFTWARE\pelvovo\ClickToDial\IntNum"))
         If Intnum = 0 Then
