@@ -89,6 +89,7 @@ Public Class Session
 
     Public ReadOnly Home As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Public ReadOnly Program As Process
+    Public ReadOnly Port As Integer
     Private ReadOnly Phone As Process
     Private ReadOnly Heard As New List(Of String)
     Private ReadOnly Copies As New List(Of Process)
@@ -96,7 +97,7 @@ Public Class Session
     Public Sub New(ByVal ParamArray Settings() As String)
         Dim Listener As New System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0)
         Listener.Start()
-        Dim Port As Integer = CType(Listener.LocalEndpoint, System.Net.IPEndPoint).Port
+        Port = CType(Listener.LocalEndpoint, System.Net.IPEndPoint).Port
         Listener.Stop()
         Phone = Desktop.Start("mono", Path.Combine(Here, "Phone.exe") & " " & Port, True)
         AddHandler Phone.OutputDataReceived, Sub(Sender, E) If E.Data IsNot Nothing Then SyncLock Heard : Heard.Add(E.Data) : End SyncLock
@@ -113,14 +114,18 @@ Public Class Session
 
     Private Shared ReadOnly Here As String = AppDomain.CurrentDomain.BaseDirectory
 
-    Private ReadOnly Property Registry As String
+    Public ReadOnly Property Registry As String
         Get
             Return Path.Combine(Home, ".mono/registry/CurrentUser/software/pelvovo/clicktodial/values.xml")
         End Get
     End Property
 
+    ''' <summary>
+    ''' A value as Mono keeps it on disk, which it writes 3 seconds after a change.
+    ''' </summary>
     Public Function Saved(ByVal Name As String) As String
-        Return XElement.Load(Registry).Elements().First(Function(V) V.@name = Name).Value
+        If Not File.Exists(Registry) Then Return Nothing
+        Return XElement.Load(Registry).Elements().FirstOrDefault(Function(V) V.@name = Name)?.Value
     End Function
 
     Public Function StartCopy() As Process
