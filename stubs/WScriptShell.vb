@@ -1,8 +1,8 @@
 ''' <summary>
 ''' Stand-in for the Windows Script Host's WScript.Shell object, which has no COM here: Mono's
 ''' CreateObject("WScript.Shell") makes this class of the program by its ProgId. It keeps the values
-''' in the registry that Mono provides (files under ~/.mono/registry, or MONO_REGISTRY_PATH).
-''' Paths are HIVE\key\...\valueName, the hive as HKCU, HKLM or its full name.
+''' in the registry that Mono provides (files under ~/.mono/registry). Paths are
+''' HIVE\key\...\valueName, the hive as HKCU or by its full name.
 ''' </summary>
 <System.Runtime.InteropServices.ProgId("WScript.Shell")> _
 Public Class WScriptShell
@@ -17,20 +17,17 @@ Public Class WScriptShell
         End If
     End Function
 
+    ''' <summary>
+    ''' Values are kept as strings, REG_SZ, the only type the program writes.
+    ''' </summary>
     Public Sub RegWrite(ByVal Path As String, ByVal Value As Object, Optional ByVal Type As String = "REG_SZ")
-        Dim Kind As Microsoft.Win32.RegistryValueKind = Microsoft.Win32.RegistryValueKind.String
-        If Type = "REG_DWORD" Then
-            Kind = Microsoft.Win32.RegistryValueKind.DWord
-        End If
-        Microsoft.Win32.Registry.SetValue(KeyName(Path), ValueName(Path), Value, Kind)
+        Microsoft.Win32.Registry.SetValue(KeyName(Path), ValueName(Path), Value, Microsoft.Win32.RegistryValueKind.String)
     End Sub
 
     Private Function KeyName(ByVal Path As String) As String
         KeyName = Left(Path, InStrRev(Path, "\") - 1)
         If KeyName Like "HKCU\*" Then
             KeyName = "HKEY_CURRENT_USER" & Mid(KeyName, 5)
-        ElseIf KeyName Like "HKLM\*" Then
-            KeyName = "HKEY_LOCAL_MACHINE" & Mid(KeyName, 5)
         End If
     End Function
 

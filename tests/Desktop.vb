@@ -87,7 +87,7 @@ End Class
 Public Class Session
     Implements IDisposable
 
-    Public ReadOnly Home As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+    Private ReadOnly Home As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Public ReadOnly Program As Process
     Public ReadOnly Port As Integer
     Private ReadOnly Phone As Process
