@@ -6,7 +6,7 @@ Imports System.Runtime.InteropServices
 Public Class Form1
 
     Private Declare Sub keybd_event Lib "user32" (ByVal bVk As Byte, ByVal bScan As Byte, ByVal dwFlags As Long, ByVal dwExtraInfo As Long) 'for specific shortcut key
-    Private Declare Function GetAsyncKeyState Lib "user32" (ByVal vKey As Long) As Integer 'test key status
+    Private Declare Function GetAsyncKeyState Lib "user32" (ByVal vKey As Integer) As Integer 'test key status
     Private MyIPPhone As String                                                       'pelvovo Adresse
     Private MyCountry As String                                                   'Landeskennzahl nach +
     Private MyArea As String                                                            'Ortskennzahl
@@ -27,9 +27,9 @@ Public Class Form1
     ''' </summary>
     Private DSicht As Double
     Private Result As Long
-    Private Declare Function SetWindowPos Lib "user32" (ByVal hwnd As Long, ByVal _
-    hWndInsertAfter As Long, ByVal x As Long, ByVal y As Long, ByVal cx As Long, _
-    ByVal cy As Long, ByVal wFlags As Long) As Long
+    Private Declare Function SetWindowPos Lib "user32" (ByVal hwnd As IntPtr, ByVal _
+    hWndInsertAfter As IntPtr, ByVal x As Integer, ByVal y As Integer, ByVal cx As Integer, _
+    ByVal cy As Integer, ByVal wFlags As Integer) As Integer
     'Window Position Constants
     Private Const HWND_TOPMOST As Integer = -1
     Private Const HWND_NOTOPMOST As Integer = -2
@@ -225,33 +225,33 @@ Public Class Form1
                         Me.Opacity = 1
                         Me.Show()
                         Me.WindowState = FormWindowState.Normal
-                        FormOnTop(1, True)
+                        FormOnTop(Me.Handle, True)
                         Me.WindowState = FormWindowState.Normal
                         ' Opacity stays at 1 until DSicht drops below 1 after 20 ticks, then fades
                         ' over 20 more, about 4 seconds in all at 100 ms.
                         DSicht = 2
+                        ' The V9 setting picks the xml-dial command syntax. The phone's reply stays in
+                        ' WebBrowser1 for Drop_Call.
+                        If Not SUP.V9Phone.Checked Then
+                            address = "http://" & MyIPPhone & "/!mod cmd PHONE APP dial " & CTDOUT      'do the job
+                        Else
+                            address = "http://" & MyIPPhone & "/!mod cmd PHONE APP xml-dial /op dial /dest " & CTDOUT
+                        End If
+                        ' Navigation errors are ignored, so an unreachable phone address fails without notice.
+                        Try
+                            WebBrowser1.Navigate(New Uri(address))
+                        Catch ex As Exception
+                        End Try
                     End If
                 End If
             End If
-            ' The V9 setting picks the xml-dial command syntax. The phone's reply stays in
-            ' WebBrowser1 for Drop_Call.
-            If Not SUP.V9Phone.Checked Then
-                address = "http://" & MyIPPhone & "/!mod cmd PHONE APP dial " & CTDOUT      'do the job
-            Else
-                address = "http://" & MyIPPhone & "/!mod cmd PHONE APP xml-dial /op dial /dest " & CTDOUT
-            End If
-            ' Navigation errors are ignored, so an unreachable phone address fails without notice.
-            Try
-                WebBrowser1.Navigate(New Uri(address))
-            Catch ex As Exception
-            End Try
         End If
     End Sub
 
     ''' <summary>
     ''' Only the z-order changes; the flags keep position and size.
     ''' </summary>
-    Public Sub FormOnTop(ByVal hWnd As Long, ByVal OnTop As Boolean)
+    Public Sub FormOnTop(ByVal hWnd As IntPtr, ByVal OnTop As Boolean)
 
 
         If OnTop = True Then
@@ -371,7 +371,7 @@ NOP:
                     IPHandle = Mid(WebBrowser1.DocumentText, pos + 11, 20)
                     pos = InStr(IPHandle, vbCr)
                     If pos Then
-                        IPHandle = Mid(IPHandle, 1, pos)
+                        IPHandle = Mid(IPHandle, 1, pos - 1)
                         address = "http://" & MyIPPhone & "/!mod cmd PHONE APP drop " & IPHandle      'do the job
                         WebBrowser1.Navigate(New Uri(address))
                     End If

@@ -1,6 +1,6 @@
 /* Stand-in for the two user32.dll calls that Form1 makes (GetAsyncKeyState, SetWindowPos).
  * Written in C because Form1 loads them with Declare ... Lib "user32": Mono looks for
- * libuser32.so beside ClicktoDial.exe. The declarations' VB Long is a C long here. */
+ * libuser32.so beside ClicktoDial.exe. The declarations' VB Integer is a C int, IntPtr a pointer. */
 #include <X11/Xlib.h>
 #include <X11/keysym.h>
 
@@ -12,7 +12,7 @@ static int down(Display *dpy, const char *keys, KeySym sym)
 
 /* Answers 0x8000 while the virtual key is down on the X display: 17 is Ctrl, 65..90 the letters
  * A..Z (their X key symbols are the small letters), and digits are the same code in both. */
-int GetAsyncKeyState(long vKey)
+int GetAsyncKeyState(int vKey)
 {
     static Display *dpy;
     char keys[32];
@@ -26,7 +26,7 @@ int GetAsyncKeyState(long vKey)
 }
 
 /* A plain stand-in: there is no window manager here to keep a window on top. */
-long SetWindowPos(long hwnd, long hWndInsertAfter, long x, long y, long cx, long cy, long wFlags)
+int SetWindowPos(void *hwnd, void *hWndInsertAfter, int x, int y, int cx, int cy, int wFlags)
 {
     return 1;
 }

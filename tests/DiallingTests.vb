@@ -67,6 +67,6 @@ Public Class NumberTests
 
     <Fact>
     Public Sub NoDigitsDialsNoNumber()
-        Assert.Equal("/!mod cmd PHONE APP dial -> no number, no call", S.Dial("call me"))
+        Assert.Null(S.Dial("call me"))
     End Sub
 End Class
