@@ -22,17 +22,13 @@ Module Phone
             If Not Parts.Success Then
                 Did = "unknown command"
             ElseIf Parts.Groups(1).Value Like "*dial*" Then
-                If Handle = "" Then
-                    Did = "no number, no call"
+                LastCall += 1
+                Calls.Add(CStr(LastCall))
+                Did = "dialling " & Handle & ", call " & LastCall
+                If Parts.Groups(1).Value = "dial" Then
+                    Reply = "<HTML><BODY><PRE>" & LastCall & vbCrLf & "</PRE></BODY></HTML>"
                 Else
-                    LastCall += 1
-                    Calls.Add(CStr(LastCall))
-                    Did = "dialling " & Handle & ", call " & LastCall
-                    If Parts.Groups(1).Value = "dial" Then
-                        Reply = "<HTML><BODY><PRE>" & LastCall & vbCrLf & "</PRE></BODY></HTML>"
-                    Else
-                        Reply = "<calls><call id='" & LastCall & "'/></calls>"
-                    End If
+                    Reply = "<calls><call id='" & LastCall & "'/></calls>"
                 End If
             ElseIf Calls.Remove(Handle) Then
                 Did = "call " & Handle & " dropped"
