@@ -134,11 +134,11 @@ Public Class Session
     End Function
 
     ''' <summary>
-    ''' Right-clicks the tray icon until a menu shows.
+    ''' Right-clicks the tray icon until a menu shows, which comes late on a busy machine.
     ''' </summary>
     Public Function OpenMenu() As Boolean
+        Dim Before() As String = Desktop.Windows()
         Return Desktop.WaitFor(Function()
-                                   Dim Before() As String = Desktop.Windows()
                                    Desktop.Run("xdotool", "mousemove 1011 12 click 3 sleep 0.7")
                                    Return Desktop.Windows().Except(Before).Any()
                                End Function, 30)
@@ -154,11 +154,16 @@ Public Class Session
 
     ''' <summary>
     ''' Copies Clip to the clipboard, then presses Ctrl+C and Q; gives what the phone says to it.
+    ''' Q held over more polls dials again, so the phone is heard until it is quiet for a second.
     ''' </summary>
     Public Function Dial(ByVal Clip As String) As String
         Desktop.Run("xclip", "-selection clipboard", Clip)
-        Dial = Answer(Sub() Desktop.Run("xdotool", "keydown ctrl keydown c sleep 0.3 keyup c keydown q"))
-        Desktop.Run("xdotool", "keyup q keyup ctrl")
+        Dial = Answer(Sub() Desktop.Run("xdotool", "keydown ctrl keydown c sleep 0.3 keyup c keydown q sleep 0.3 keyup q keyup ctrl"))
+        Dim Count As Integer
+        Do
+            Count = Heard.Count
+            Thread.Sleep(1000)
+        Loop Until Heard.Count = Count
     End Function
 
     ''' <summary>
