@@ -269,12 +269,12 @@ Public Class Form1
     End Sub
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim procCount As Integer = 0
-        ' The count covers every process on the machine, this one included, so a second copy ends
-        ' here. A value of YES skips the check.
+        ' The count covers every ClicktoDial process on the machine, this one included, so a second
+        ' copy ends here. A value of YES skips the check.
         If RegRead("HKCU\SOFTWARE\pelvovo\ClickToDial\Citrix") = "YES" Then
         Else
             Dim proc As New Process
-            Dim processList() As Process = Process.GetProcesses
+            Dim processList() As Process = Process.GetProcessesByName("ClicktoDial")
             For Each proc In processList
                 If proc.ProcessName = "ClicktoDial" Then
                     procCount += 1

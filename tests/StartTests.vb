@@ -7,6 +7,8 @@ Public Class StartTests
     <Fact>
     Public Sub StartsHiddenWithItsMenuInTheTray()
         Dim Before() As String = Desktop.Windows()
+        ' Processes that end while the program looks for a second copy of itself.
+        Desktop.Start("timeout", "10 sh -c ""while :; do sleep 0.02 & sleep 0.01; done""")
         Using S As New Session()
             Assert.True(Desktop.WaitFor(Function() Desktop.Windows().SequenceEqual(Before)))
             Assert.True(S.OpenMenu())
