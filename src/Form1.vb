@@ -16,11 +16,11 @@ Public Class Form1
     Private MyKey As String
     Private address As String
     ''' <summary>
-    ''' Tastel is 1 while Ctrl is down. Bastel counts hotkey presses during that hold, and reaching
-    ''' 2 dials.
+    ''' CtrlDown is 1 while Ctrl is down. HotkeyCount counts hotkey presses during that hold, and
+    ''' reaching 2 dials.
     ''' </summary>
-    Private Tastel As Integer
-    Private Bastel As Integer
+    Private CtrlDown As Integer
+    Private HotkeyCount As Integer
     Private Intnum As Integer
     ''' <summary>
     ''' Remaining visibility of the dial banner. Values above 1 keep it fully opaque.
@@ -56,16 +56,16 @@ Public Class Form1
         ' Letting go of Ctrl resets the count, so both presses must fall within one hold.
         If CompKey(17, "STRG") Then
             System.Diagnostics.Debug.Print("STRG")
-            Tastel = 1
+            CtrlDown = 1
         Else
-            Tastel = 0
-            Bastel = 0
+            CtrlDown = 0
+            HotkeyCount = 0
         End If
 
 
         ' A Tag of 1 makes the next C press or dial reload the registry settings first. With the
         ' default key C, this block and the next both fire in one tick, so a single Ctrl+C already
-        ' brings Bastel to 2.
+        ' brings HotkeyCount to 2.
         If CompKey(67, "C") Then
             If WebBrowser1.Tag = 1 Then
                 readReg()
@@ -73,9 +73,9 @@ Public Class Form1
             End If
             System.Diagnostics.Debug.Print("CTRL+C")
 
-            If Tastel = 1 Then
-                If Bastel = 0 Then
-                    Bastel = 1
+            If CtrlDown = 1 Then
+                If HotkeyCount = 0 Then
+                    HotkeyCount = 1
                 Else
 
                 End If
@@ -91,11 +91,11 @@ Public Class Form1
         If CompKey(Asc(MyKey), MyKey) Then
             System.Diagnostics.Debug.Print("CTRL+Q")
 
-            If Tastel = 1 Then
-                If Bastel = 1 Then
-                    Bastel = 2
+            If CtrlDown = 1 Then
+                If HotkeyCount = 1 Then
+                    HotkeyCount = 2
                 Else
-                    Bastel = 1
+                    HotkeyCount = 1
                 End If
             Else
 
@@ -104,22 +104,22 @@ Public Class Form1
 
         End If
 
-        If Bastel > 1 Then
+        If HotkeyCount > 1 Then
             System.Diagnostics.Debug.Print("Dial")
-            Tastel = 0
-            Bastel = 0
+            CtrlDown = 0
+            HotkeyCount = 0
             If My.Computer.Clipboard.ContainsText Then
-                Dim conteneur As Long
-                conteneur = Len(My.Computer.Clipboard.GetText) 'clipboard is not empty
-                If conteneur > 0 Then
+                Dim clipLength As Long
+                clipLength = Len(My.Computer.Clipboard.GetText) 'clipboard is not empty
+                If clipLength > 0 Then
                     If WebBrowser1.Tag = 1 Then
                         readReg()
                         WebBrowser1.Tag = 0
                     End If
 
                     ' Only the first 100 characters are scanned.
-                    If conteneur > 100 Then
-                        conteneur = 100 '
+                    If clipLength > 100 Then
+                        clipLength = 100 '
                     End If
 
                     Dim tocheck As String = ""
@@ -129,7 +129,7 @@ Public Class Form1
                     Dim zcount As Integer = 0
                     CTDOUT = ""
 
-                    For i = 1 To conteneur
+                    For i = 1 To clipLength
                         tocheck = Mid(My.Computer.Clipboard.GetText, i, 1)
 
                         If tocheck = "" Then
@@ -308,7 +308,7 @@ Public Class Form1
         End If
         Me.Hide()
         Me.Visible = False
-        Tastel = 0
+        CtrlDown = 0
     End Sub
 
     ''' <summary>
@@ -340,7 +340,7 @@ NOP:
     Private Sub ContextMenuStrip1_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
     End Sub
 
-    Private Sub Info_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Info.Click
+    Private Sub Info_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Info.Click
         MsgBox("pelvovo Click to Dial V1.04 (c) zaldeza 2009/2010/2011", MsgBoxStyle.Information)
     End Sub
 
