@@ -54,7 +54,7 @@ Public Class Form1
         End If
 
         ' Letting go of Ctrl resets the count, so both presses must fall within one hold.
-        If CompKey(17, "STRG") Then
+        If CompKey(Keys.ControlKey, "STRG") Then
             System.Diagnostics.Debug.Print("STRG")
             CtrlDown = 1
         Else
@@ -66,7 +66,7 @@ Public Class Form1
         ' A Tag of 1 makes the next C press or dial reload the registry settings first. With the
         ' default key C, this block and the next both fire in one tick, so a single Ctrl+C already
         ' brings HotkeyCount to 2.
-        If CompKey(67, "C") Then
+        If CompKey(Keys.C, "C") Then
             If WebBrowser1.Tag = 1 Then
                 readReg()
                 WebBrowser1.Tag = 0
@@ -273,7 +273,7 @@ Public Class Form1
         ' copy ends here. A value of YES skips the check.
         If RegRead("HKCU\SOFTWARE\pelvovo\ClickToDial\Citrix") = "YES" Then
         Else
-            Dim proc As New Process
+            Dim proc As Process
             Dim processList() As Process = Process.GetProcessesByName("ClicktoDial")
             For Each proc In processList
                 If proc.ProcessName = "ClicktoDial" Then
